@@ -989,7 +989,7 @@ hiba:   ser_verify = True
                                 i += 3
                             Next
                         Case 4      'extend adressbit
-                            n = ln(4) + ln(5) * 256
+                            n = ln(4) * 256 + ln(5)
                     End Select
                 End If
             End While
