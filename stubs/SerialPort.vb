@@ -219,7 +219,6 @@ Namespace System.IO.Ports
         Private Sub Written(addr As Integer, n As Integer)
             If addr <= &H81D And addr + n > &H81D AndAlso (Word(&H81C) And &H8000) <> 0 Then
                 soundEnd = clock.ElapsedMilliseconds + Word(&H81A) * 1000 \ 16
-                SetWord(&H81C, Word(&H81C) And &H7FFF)
             End If
             If addr <= &H946 And addr + n > &H946 AndAlso Memory(&H946) = 2 Then
                 chantStart = clock.ElapsedMilliseconds : Memory(&H946) = 0
