@@ -13,7 +13,7 @@ Module Ui
 
     ''' <summary>
     ''' Queues answers for the next dialogs: a MsgBoxResult for a message box, a path for a file
-    ''' or folder dialog, a string for an input box.
+    ''' or folder dialog, the text for an input box.
     ''' </summary>
     Sub Answer(ParamArray a() As Object)
         For Each x In a
@@ -51,7 +51,10 @@ Module Ui
                         Field(d, "openSaveButton").PerformClick()
                     End If
                 Case Else
-                    Continue For
+                    ' An input box: a modal form with a text box and an accept button.
+                    If Not f.Modal Or f.AcceptButton Is Nothing Then Continue For
+                    f.Controls.OfType(Of TextBox).First().Text = answers.Dequeue()
+                    f.AcceptButton.PerformClick()
             End Select
             Exit Sub
         Next
