@@ -132,8 +132,8 @@ Namespace System.IO.Ports
     ''' sound and chant timing, and a program memory filled through the programming commands.
     ''' </summary>
     Public Class SoundModule
-        Public Const Name As String = "HANGMODUL1"
-        Public Const PageBuffer As Integer = &H4000
+        Private Const Name As String = "HANGMODUL1"
+        Private Const PageBuffer As Integer = &H4000
         Public ReadOnly Memory(&HFFFF) As Byte
         Public ReadOnly Program(&H3FFFF) As Integer
         Private ReadOnly pending As New List(Of Byte)
