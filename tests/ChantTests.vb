@@ -27,7 +27,7 @@ Public Class ChantTests
         Dim f = Start()
         Dim kx = LinkTests.Koral(f, "Gloria")
         kx.Text = "Dicsőség, Ének" : kx.Modified = True
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        Dim file = TempPath(".txt")
         Answer(file)
         f.s_koral.PerformClick()
         Dim enc = System.Text.Encoding.Default
@@ -39,7 +39,7 @@ Public Class ChantTests
 
     <Fact>
     Public Sub StatisticsCountFilesPerKeywordLine()
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Dim dir = TempPath("")
         IO.Directory.CreateDirectory(dir)
         ' Only a file's first match counts; a match on a last line without a line break is skipped.
         IO.File.WriteAllText(IO.Path.Combine(dir, "a.txt"), "Kyrie .air 3" + vbCrLf + ".air 5" + vbCrLf)

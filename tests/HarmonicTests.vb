@@ -121,7 +121,7 @@ Public Class HarmonicTests
     Public Sub SaveWritesTheTableWithoutModifiedBits()
         Dim f = Start()
         f.NewToolStripMenuItem.PerformClick()
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".register")
+        Dim file = TempPath(".register")
         Answer(file)
         f.SaveToolStripMenuItem.PerformClick()
         Assert.Equal("Regiszterteszt: " + file, f.Text)

@@ -17,7 +17,7 @@ Public Class LinkTests
     End Function
 
     Friend Shared Function Koral(f As register.register, text As String) As TextBox
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        Dim file = TempPath(".txt")
         IO.File.WriteAllText(file, text)
         Answer(file)
         f.b_koral.PerformClick()
@@ -137,7 +137,7 @@ Public Class LinkTests
     End Sub
 
     Private Shared Function HexFile(ParamArray records() As String) As String
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".hex")
+        Dim file = TempPath(".hex")
         IO.File.WriteAllLines(file, records)
         Return file
     End Function

@@ -109,12 +109,17 @@ Module Ui
         Return f
     End Function
 
+    ''' <summary>A new path in the temporary folder, ending in ext.</summary>
+    Function TempPath(ext As String) As String
+        Return IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ext)
+    End Function
+
     ''' <summary>A register file: record 0 and record 2 in use, the rest empty.</summary>
     Function SampleFile() As String
         Dim b(127) As Byte
         b(0) = &HFB : b(1) = &HB : b(2) = &HFE : b(3) = &HFF : b(4) = &HE8 : b(5) = 3 : b(6) = 3 : b(7) = 2
         b(32) = 10 : b(33) = 1 : b(46) = 0 : b(47) = &H80
-        Dim p = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".register")
+        Dim p = TempPath(".register")
         IO.File.WriteAllBytes(p, b)
         Return p
     End Function
