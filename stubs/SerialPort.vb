@@ -3,7 +3,8 @@
 ' here, so App.vbproj builds this file in its place outside Windows. Bytes written go, after a
 ' short line delay, to a SoundModule that works them out on its 64 KB memory and answers; the
 ' answer arrives in the receive buffer and raises DataReceived on the line's worker thread once
-' it holds ReceivedBytesThreshold bytes.
+' it holds ReceivedBytesThreshold bytes. The stand-in ports are COM1 and COM2; the module sits on
+' COM1, and COM2 opens but, with nothing attached, never answers.
 Imports System.ComponentModel
 Imports System.Threading
 
@@ -28,7 +29,11 @@ Namespace System.IO.Ports
         Private ReadOnly device As New SoundModule
         Private ReadOnly inbuf As New List(Of Byte)
         Private ReadOnly line As New Queue(Of Byte())
-        Private sending As Integer, gen As Integer
+        Private sending As Integer, gen As Integer, attached As Boolean
+
+        Public Shared Function GetPortNames() As String()
+            Return {"COM1", "COM2"}
+        End Function
 
         Public Sub New(container As IContainer)
             container.Add(Me)
@@ -37,6 +42,7 @@ Namespace System.IO.Ports
         Public Sub Open()
             If _IsOpen Then Throw New InvalidOperationException("The port is already open.")
             _IsOpen = True : gen += 1
+            attached = String.Equals(PortName, GetPortNames()(0), StringComparison.OrdinalIgnoreCase)
             Dim worker As New Thread(AddressOf Carry) With {.IsBackground = True, .Name = PortName}
             worker.Start(gen)
         End Sub
@@ -116,6 +122,7 @@ Namespace System.IO.Ports
                     If line.Count = 0 OrElse line.Peek() IsNot b Then Continue Do
                     line.Dequeue() : sending -= b.Length
                 End SyncLock
+                If Not attached Then Continue Do
                 answer = device.Receive(b)
                 If answer.Length = 0 Then Continue Do
                 Thread.Sleep(answer.Length * 10000 \ BaudRate)
