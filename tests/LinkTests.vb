@@ -41,6 +41,27 @@ Public Class LinkTests
     End Sub
 
     <Fact>
+    Public Sub PortIsChosenFromTheStatusStrip()
+        ' With no port saved, the start takes the first port of the list.
+        Dim f = Start(SampleFile(), Sub() My.Settings.comport = 0)
+        Assert.True(Until(Function() f.sl.Text = "HANGMODUL1"))
+        Assert.Equal({"Com1", "1"}, {f.stcom.Text, My.Settings.comport.ToString()})
+        f.stcom.ShowDropDown()
+        Assert.Equal({"COM1", "COM2"}, f.stcom.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        f.stcom.DropDownItems(1).PerformClick()
+        Assert.Equal({"Com2", "2"}, {f.stcom.Text, My.Settings.comport.ToString()})
+        ' Nothing answers on COM2: the ID request keeps timing out.
+        Assert.True(Until(Function() f.sl.Text = "instr"))
+        Pump(500)
+        Assert.Equal("instr", f.sl.Text)
+        f.stcom.ShowDropDown()
+        f.stcom.DropDownItems(0).PerformClick()
+        Assert.True(Until(Function() f.sl.Text = "HANGMODUL1"))
+        Assert.Equal("Com1", f.stcom.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub RepliesAreCheckedAgainstTheFrameSent()
         Dim f = Start()
         f.ser_wr(0) = &HC0 : f.ser_wr(1) = 0 : f.ser_wr(2) = 0
