@@ -27,6 +27,17 @@ Public Class HarmonicTests
         Assert.False(Harmonic(f, 2).CheckBox1.Checked)
         Assert.False(f.modify(1))
         f.Close()
+        ' A remembered file that is gone starts with no records; a short one gets empty records.
+        f = Start(TempPath(".register"))
+        Assert.Equal("1000", f.TextBox1.Text)
+        Assert.Empty(Windows(f))
+        f.Close()
+        Dim part = TempPath(".register")
+        IO.File.WriteAllBytes(part, {&HFB, 1})
+        f = Start(part)
+        Assert.Equal({" 0.harmonikus"}, Windows(f))
+        Assert.Equal(128, f.harm.Length)
+        f.Close()
     End Sub
 
     <Fact>

@@ -51,8 +51,8 @@ Public Class register
         If My.Settings.comport < 1 Then
             stcom_DropDownOpening(sender, e)
             ' Menu items are port names, and Mid from character 4 drops the 3-letter prefix, e.g.
-            ' "COM3" gives 3.
-            My.Settings.comport = Val(Mid(stcom.DropDownItems(0).Text, 4))
+            ' "COM3" gives 3. With no port on the machine comport stays 0 and no port is opened.
+            If stcom.DropDownItems.Count > 0 Then My.Settings.comport = Val(Mid(stcom.DropDownItems(0).Text, 4))
         End If
         ReDim harm(127)
         RadioButton1.Checked = True
@@ -222,15 +222,16 @@ Public Class register
     End Function
 
     Sub fileload()
-        If My.Settings.f_name <> "" Then
+        If My.Computer.FileSystem.FileExists(My.Settings.f_name) Then
             For Each ChildFrm As Form In Me.MdiChildren
                 ChildFrm.Close()
             Next
             Dim i As Integer
             For i = 0 To 127 : harm(i) = 0 : Next
             ' harm takes the file's length. The loops here and elsewhere index up to byte 127, so
-            ' the file must have at least 128 bytes.
+            ' a shorter file is padded with empty records.
             harm = My.Computer.FileSystem.ReadAllBytes(My.Settings.f_name)
+            If harm.Length < 128 Then ReDim Preserve harm(127)
             Me.Text = "Regiszterteszt: " + My.Settings.f_name
             For i = 0 To 7
                 ' Opens a window only for records whose in-use bit is set.
