@@ -192,6 +192,11 @@ Public Class LinkTests
         f.ProgramLetöltéseToolStripMenuItem.PerformClick()
         Assert.Equal(&H30201, f.pl(&H4000))
         Assert.Equal(&H4200, f.pl.GetUpperBound(0))
+        ' A jump to word 234 grows pl to the end of its page, erased up to the new word.
+        Answer(HexFile(":020000040000FA", ":040000005634120060", ":0408D000ABCDEF00BD", ":00000001FF"), MsgBoxResult.Ok, MsgBoxResult.No)
+        f.ProgramLetöltéseToolStripMenuItem.PerformClick()
+        Assert.Equal({&H123456, &HFFFFFF, &HEFCDAB}, {f.pl(0), f.pl(&H233), f.pl(&H234)})
+        Assert.Equal(&H400, f.pl.GetUpperBound(0))
         Assert.False(f.ser_prg_en)
         f.Close()
     End Sub

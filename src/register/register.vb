@@ -975,10 +975,10 @@ hiba:   ser_verify = True
                             s = (n * &H10000 + j) / 4
                             If s >= pl.GetUpperBound(0) Then
                                 ' Rounds past s to the next 512-word boundary, e.g. s = 234 gives
-                                ' 400.
+                                ' 400, and erases the page that holds s.
                                 addr = (s And &HFFFFFE00) + &H200
                                 ReDim Preserve pl(addr)
-                                For i = s To s + &H1FF
+                                For i = (s And &HFFFFFE00) To addr - 1
                                     pl(i) = &HFFFFFF
                                 Next
                             End If
