@@ -558,13 +558,13 @@ parancs_hiba:
                 End If
             Case 6      'koral download
                 If ser_verify(2, 64 + 4) Then Exit Sub
-                koral_addr += 64
-                ' The download stops once the offset passes the text length plus one. Example: 104
-                ' characters go in blocks at 0 and 64, and after 128 the download ends.
-                If koral_addr > (Len(ser_koral) + 1) Then
+                ' The download stops once the next offset passes the text length, so tmr_Tick never
+                ' sees the offset past it. Example: 104 characters go in blocks at 0 and 64, and
+                ' after 128 the download ends.
+                If koral_addr + 64 > Len(ser_koral) Then
                     koral_download = False : GoTo 1
                 Else
-                    GoTo 0
+                    koral_addr += 64 : GoTo 0
                 End If
             Case 7      'lejátszás info
                 If ser_verify(1, ser_j - 2) Then Exit Sub
