@@ -175,7 +175,7 @@ Public Class HarmonicTests
         f.ToolStripButton1.PerformClick()
         Dim rx As TextBox = f.MdiChildren.First(Function(c) c.Name = "Report").Controls("rx")
         Assert.Equal(".register=" + vbCrLf +
-                     "state=1,audio=1,octav=2,a_ampl=251,d0_a=-2,c0_a=1000,s_ampl=3,d0_d=0,c0_d=0,d0_r=0,c0_r=0" + vbCrLf +
+                     "state=1,audio=1,octav=2,a_ampl=-5,d0_a=-2,c0_a=1000,s_ampl=3,d0_d=0,c0_d=0,d0_r=0,c0_r=0" + vbCrLf +
                      "state=0,audio=0,octav=0,a_ampl=10,d0_a=0,c0_a=0,s_ampl=,d0_d=0,c0_d=0,d0_r=0,c0_r=-32768" + vbCrLf, rx.Text)
         Harmonic(f, 2).Close()
         f.TextBox3.Text = "1"

@@ -578,8 +578,10 @@ parancs_hiba:
 
             Case 11      'start tempó után
                 If ser_verify(2, 10) Then Exit Sub
-                ' The tempo is sent once per change; 0 means nothing is pending.
-                koral_tempo = 0 : GoTo 1
+                ' The tempo is sent once per change; 0 means nothing is pending. A tempo set while
+                ' this acknowledgement was on its way stays pending.
+                If koral_tempo = ser_wr(4) Then koral_tempo = 0
+                GoTo 1
             Case Is > 99    'feltöltés alatti parancsok
                 download_ser()
 
@@ -724,7 +726,10 @@ hiba:   ser_verify = True
         For i = 0 To 7
             If harm(i * 16 + 1) And 1 Then
                 t = t + "state=" + Format((harm(i * 16 + 1) And 2) / 2, "0") + ",audio=" + Format((harm(i * 16 + 1) And 8) / 8, "0")
-                t = t + ",octav=" + Format(harm(i * 16 + 7), "") + ",a_ampl=" + Format(harm(i * 16 + 0), "") + ","
+                ' a_ampl and s_ampl are signed bytes, as in the harmonic window.
+                v = harm(i * 16 + 0)
+                If v > 127 Then v = v - 256
+                t = t + ",octav=" + Format(harm(i * 16 + 7), "") + ",a_ampl=" + Format(v, "") + ","
                 v = harm(i * 16 + 2)
                 v = v + harm(i * 16 + 3) * 256
                 If v > &H7FFF Then v = v Or &HFFFF0000
@@ -733,7 +738,9 @@ hiba:   ser_verify = True
                 v = v + harm(i * 16 + 5) * 256
                 If v > &H7FFF Then v = v Or &HFFFF0000
                 t = t + "c0_a=" + Format(v, "") + ","
-                t = t + "s_ampl=" + Format(harm(i * 16 + 6), "#") + ","
+                v = harm(i * 16 + 6)
+                If v > 127 Then v = v - 256
+                t = t + "s_ampl=" + Format(v, "#") + ","
                 v = harm(i * 16 + 8)
                 v = v + harm(i * 16 + 9) * 256
                 If v > &H7FFF Then v = v Or &HFFFF0000
@@ -1156,7 +1163,8 @@ fileop:
         i2 = InStr(i1, tx, vbCrLf)
         If i2 = 0 Then Exit Sub
         c = Mid(tx, i1, i2 - i1)
-        i1 = InStr(1, stat_txt, c)
+        ' The key is looked up as "key:" at a line start, so ".air 3" doesn't match ".air 35:1".
+        i1 = InStr(1, vbCrLf + stat_txt, vbCrLf + c + ":")
         i2 = 1
         If i1 > 0 Then
             i2 = InStr(i1, stat_txt, vbCrLf)
