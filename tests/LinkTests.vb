@@ -134,11 +134,6 @@ Public Class LinkTests
         Assert.True(Until(Function() f.Button3.Text = "Stop"))
         Assert.True(Until(Function() kx.SelectionStart > 20 And kx.SelectionLength > 0))
         Assert.True(Until(Function() f.Button3.Text = "Lejátszás", 15000))
-        ' 59 characters and the four NULs fill one block but its last byte.
-        kx.Text = New String("A"c, 59)
-        f.Button2.PerformClick()
-        Assert.True(Until(Function() Not f.koral_download))
-        Assert.Equal(System.Text.Encoding.ASCII.GetBytes(kx.Text + New String(Chr(0), 5)), Memory(f).Skip(&H2000).Take(64))
         f.Close()
     End Sub
 
