@@ -124,10 +124,8 @@ Public Class register
         harm_form.Height = 200
         harm_form.MdiParent = Me
         With harm_form
-            Dim j, a As Integer, t As String
-            j = 0 : a = 0
-            t = Str(i) + ".harmonikus"
-            .Text = t
+            Dim j, a As Integer
+            .Text = Str(i) + ".harmonikus"
             Select Case f
                 Case 0
                     For j = 0 To 15
@@ -251,9 +249,7 @@ Public Class register
     End Sub
 
     Private Sub stcom_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles stcom.DropDownItemClicked
-        Dim i As String
-        i = e.ClickedItem.Text
-        My.Settings.comport = Val(Mid(i, 4))
+        My.Settings.comport = Val(Mid(e.ClickedItem.Text, 4))
         ser_open()
 
     End Sub
@@ -609,9 +605,6 @@ sp_err:
                 For ser_i = 1 To l
                     ser_k = ser_k + ser_rd(ser_i)
                 Next
-                If ser_st > 99 Then
-                    ser_k = ser_k
-                End If
                 ser_k = (Not ser_k) And &HFF
                 ' After the loop ser_i is l + 1, the checksum position.
                 If ser_k <> ser_rd(ser_i) Then GoTo hiba
@@ -640,15 +633,13 @@ hiba:   ser_verify = True
     Private Sub filter()
         Dim a, d, e As Single
         Dim b, c As Single
-        Dim k As Boolean
-        k = True
         a = Val(TextBox1.Text)
         c = Val(TextBox2.Text)
         e = 1 / Math.Tan(Math.PI * c / a)
         If RadioButton1.Checked = False Then
             d = -e / (1 + e) : b = (1 - e) / (1 + e)
         Else
-            If RadioButton1.Checked = k Then
+            If RadioButton1.Checked Then
                 d = (1 / (1 + e)) : b = (1 - e) / (1 + e)
             End If
         End If
@@ -721,7 +712,7 @@ hiba:   ser_verify = True
         ' One line per used record. s_ampl uses the "#" format, so a zero prints as an empty
         ' field.
         Dim t As String = ".register=" + vbCrLf
-        Dim v, i As Integer, j As Integer
+        Dim v, i As Integer
         v = 0
         For i = 0 To 7
             If harm(i * 16 + 1) And 1 Then
@@ -936,7 +927,6 @@ hiba:   ser_verify = True
     ''' </summary>
     Private Sub ProgramLetöltéseToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProgramLetöltéseToolStripMenuItem.Click
         Dim a As String, i, j, k, s, n, addr As Integer
-        Dim fj As System.IO.StreamReader
         Dim b As String
         Dim ln(64) As Integer
         Dim OpenFileDialog As New OpenFileDialog()
@@ -992,8 +982,7 @@ hiba:   ser_verify = True
                             ' i advances by 4 per word (3 here plus Next), and the fourth byte of
                             ' each group is dropped.
                             For i = 4 To k - 1 + 4
-                                a = ln(i) + 256 * ln(i + 1) + &H10000 * ln(i + 2)
-                                pl(s + (i - 4) / 4) = a
+                                pl(s + (i - 4) / 4) = ln(i) + 256 * ln(i + 1) + &H10000 * ln(i + 2)
                                 i += 3
                             Next
                         Case 4      'extend adressbit
@@ -1168,7 +1157,6 @@ fileop:
         i2 = 1
         If i1 > 0 Then
             i2 = InStr(i1, stat_txt, vbCrLf)
-            If i1 = 0 Then Exit Sub
             Dim d As String = Mid(stat_txt, i1, i2 - i1)
             stat_txt = Strings.Left(stat_txt, i1 - 1) + Mid(stat_txt, i2 + 2)
             i1 = InStr(1, d, ":")
