@@ -809,7 +809,7 @@ hiba:   ser_verify = True
             End If
         Next
         Dim OpenFileDialog As New OpenFileDialog()
-        Dim x As Form
+        Dim koral_form As Form
         Dim kx As TextBox
 
         If koral_ch Then
@@ -817,14 +817,14 @@ hiba:   ser_verify = True
         End If
         OpenFileDialog.Filter = "Text Files (*.txt)|*.txt|All Files (*.*)|*.*"
         If OpenFileDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            x = New Form
-            x.Name = "Koral"
-            x.Width = 1000 : x.Height = 300
-            x.Text = "Koral:" + OpenFileDialog.FileName
-            x.MdiParent = Me
-            x.Icon = Me.Icon
+            koral_form = New Form
+            koral_form.Name = "Koral"
+            koral_form.Width = 1000 : koral_form.Height = 300
+            koral_form.Text = "Koral:" + OpenFileDialog.FileName
+            koral_form.MdiParent = Me
+            koral_form.Icon = Me.Icon
 
-            With x
+            With koral_form
                 kx = New TextBox
                 kx.Name = "kx"
                 kx.Multiline = True
@@ -835,7 +835,7 @@ hiba:   ser_verify = True
                 .Controls.Add(kx)
                 AddHandler .FormClosing, AddressOf Me.koral_closing
                 kx.Text = My.Computer.FileSystem.ReadAllText(OpenFileDialog.FileName, System.Text.Encoding.Default)
-                x.Show() : koral_ch = False
+                koral_form.Show() : koral_ch = False
                 kx.SelectionLength = 0 : kx.Modified = False
             End With
         End If
