@@ -135,7 +135,7 @@ Namespace System.IO.Ports
     End Class
 
     ''' <summary>
-    ''' The sound module: frames of ../shared/JOBS.md on a 64 KB memory, with the status word, the
+    ''' The sound module: the program's frames worked out on a 64 KB memory, with the status word, the
     ''' sound and chant timing, and a program memory filled through the programming commands.
     ''' </summary>
     Public Class SoundModule

@@ -1,4 +1,4 @@
-''' <summary>J15, J16, J22: chant texts in their Koral window, and the keyword statistics.</summary>
+''' <summary>Chant texts in their Koral window, and the keyword statistics.</summary>
 Public Class ChantTests
 
     <Fact>

@@ -1,4 +1,4 @@
-''' <summary>J1-J8, J12, J14: the start, the register table and its harmonic windows, files, filter, report.</summary>
+''' <summary>The start, the register table and its harmonic windows, files, filter, report.</summary>
 Public Class HarmonicTests
 
     Private Shared Function Windows(f As Form) As List(Of String)

@@ -1,4 +1,4 @@
-''' <summary>J9-J11, J13, J17-J21: the serial link to the (stand-in) sound module and the jobs on it.</summary>
+''' <summary>The serial link to the (stand-in) sound module and the jobs on it.</summary>
 Public Class LinkTests
 
     Private Shared Function Memory(f As register.register) As Byte()
